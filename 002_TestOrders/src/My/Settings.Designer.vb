@@ -54,6 +54,16 @@ Namespace My
                 Return CType(Me("TestOrders_OrderSubmissionWebService_OrderSubmissionService"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://hub.example/orders/service")>  _
+        Public ReadOnly Property TestOrders_OrderWebService_OrderService() As String
+            Get
+                Return CType(Me("TestOrders_OrderWebService_OrderService"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

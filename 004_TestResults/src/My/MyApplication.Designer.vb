@@ -2,6 +2,9 @@ Namespace My
 
     Partial Friend Class MyApplication
 
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = My.Forms.TestResults
+        End Sub
     End Class
 
 End Namespace

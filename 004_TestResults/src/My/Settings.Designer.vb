@@ -53,6 +53,36 @@ Namespace My
                 Return CType(Me("TestResults_ResultsRetrievalWebService_RetrieveResultsService"),String)
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://hub.example/results/observation/service")>  _
+        Public ReadOnly Property TestResults_ObservationResultsWebService_ObservationResultService() As String
+            Get
+                Return CType(Me("TestResults_ObservationResultsWebService_ObservationResultService"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://hub.example/results/printable/service")>  _
+        Public ReadOnly Property TestResults_PrintableResultsWebService_PrintableResultsService() As String
+            Get
+                Return CType(Me("TestResults_PrintableResultsWebService_PrintableResultsService"),String)
+            End Get
+        End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://hub.example/results/retrieval/service")>  _
+        Public ReadOnly Property TestResults_ResultsRetrievalWebService_ResultsWebService() As String
+            Get
+                Return CType(Me("TestResults_ResultsRetrievalWebService_ResultsWebService"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -14,7 +14,7 @@ Namespace PrintableResultsWebService
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Web.Services.WebServiceBindingAttribute(Name:="PrintableResultsServicePort", [Namespace]:="http://medplus.com/resultsHub/observations"),  _
-     System.Xml.Serialization.SoapIncludeAttribute(GetType(TestResults.PrintableResultsWebService.ProviderAccount))>  _
+     System.Xml.Serialization.SoapIncludeAttribute(GetType(Global.TestResults.PrintableResultsWebService.ProviderAccount))>  _
     Partial Public Class PrintableResultsService
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         

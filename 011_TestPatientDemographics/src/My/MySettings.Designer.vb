@@ -38,6 +38,16 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://hub.example/demographics/service")>  _
+        Public ReadOnly Property TestPatientDemographics_PatientDemographicWebService_DemographicService() As String
+            Get
+                Return CType(Me("TestPatientDemographics_PatientDemographicWebService_DemographicService"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

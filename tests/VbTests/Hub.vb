@@ -11,7 +11,7 @@ Public Module Hub
     ''' <summary>The base URL of the running stand-in, as a user types it in a form's URL box.</summary>
     Public ReadOnly Property Url As String
         Get
-            server.Force()
+            Dim running = server.Value
             Return "http://127.0.0.1:" & Port & "/"
         End Get
     End Property

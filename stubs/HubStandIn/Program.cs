@@ -1,0 +1,38 @@
+// The hub's stand-in: starts the web services the parts call.
+// Arguments: --port N (http on 127.0.0.1, default 8080), --https-port N (https on 127.0.0.1 with
+// the certificate stubs/setup makes in cert/; no https when not given).
+using System.Net;
+using System.Security.Cryptography.X509Certificates;
+using HubStandIn;
+
+int port = 8080;
+int? httpsPort = null;
+for (int i = 0; i + 1 < args.Length; i += 2)
+{
+    if (args[i] == "--port") port = int.Parse(args[i + 1]);
+    else if (args[i] == "--https-port") httpsPort = int.Parse(args[i + 1]);
+}
+
+var builder = WebApplication.CreateBuilder();
+builder.Logging.SetMinimumLevel(LogLevel.Warning);
+builder.WebHost.ConfigureKestrel(k =>
+{
+    k.Listen(IPAddress.Loopback, port);
+    if (httpsPort is int hp) k.Listen(IPAddress.Loopback, hp, l => l.UseHttps(Certificate()));
+});
+var app = builder.Build();
+app.MapGet("/", () => "hub stand-in is up");
+Radiology.Map(app);
+Documents.Map(app);
+app.Run();
+
+// The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).
+static X509Certificate2 Certificate()
+{
+    for (var dir = new DirectoryInfo(AppContext.BaseDirectory); dir != null; dir = dir.Parent)
+    {
+        var crt = Path.Combine(dir.FullName, "cert", "hub.crt");
+        if (File.Exists(crt)) return X509Certificate2.CreateFromPemFile(crt, Path.Combine(dir.FullName, "cert", "hub.key"));
+    }
+    throw new FileNotFoundException("cert/hub.crt not found: run stubs/setup");
+}

@@ -23,7 +23,10 @@ builder.WebHost.ConfigureKestrel(k =>
 var app = builder.Build();
 app.MapGet("/", () => "hub stand-in is up");
 Radiology.Map(app);
+OAuth.Map(app);
+Orders.Map(app);
 Documents.Map(app);
+Demographics.Map(app);
 app.Run();
 
 // The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).

@@ -26,7 +26,6 @@ Radiology.Map(app);
 OAuth.Map(app);
 Orders.Map(app);
 Documents.Map(app);
-Demographics.Map(app);
 app.Run();
 
 // The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).

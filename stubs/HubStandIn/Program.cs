@@ -26,6 +26,8 @@ Radiology.Map(app);
 OAuth.Map(app);
 Orders.Map(app);
 Documents.Map(app);
+Compendiums.Map(app);
+Demographics.Map(app);
 app.Run();
 
 // The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).

@@ -19,8 +19,9 @@ Public Module Hub
     Private Function Start() As Process
         Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
         Dim dll = Path.Combine(root, "stubs/HubStandIn/bin/Debug/net10.0/HubStandIn.dll")
-        Dim p = Process.Start(New ProcessStartInfo("dotnet", """" & dll & """ --port " & Port) With {.UseShellExecute = False})
-        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()
+        ' The shell stops the stand-in when its standard input closes, that is when the test host ends.
+        Dim command = "dotnet '" & dll & "' --port " & Port & " & read x; kill $!"
+        Dim p = Process.Start(New ProcessStartInfo("sh", "-c """ & command & """") With {.UseShellExecute = False, .RedirectStandardInput = True})
         For i = 1 To 150
             Try
                 Using New WebClient().OpenRead("http://127.0.0.1:" & Port & "/")

@@ -686,7 +686,7 @@ Partial Class TestResults
             Dim currentProp As String
             Dim iIndex As Integer = 0
             Dim iDocument As Integer = 0
-            ' The fixed size is 51 slots, indices 0..50. A "documents" count reaching 51 throws
+            ' The fixed size is 51 slots, indices 0..50. A "documents" count reaching 52 throws
             ' IndexOutOfRangeException. Resizing asHL7Messages here also drops any HL7 messages
             ' held from earlier.
             ReDim asHL7Messages(50), asFileNames(50), asPDFs(50)
@@ -704,7 +704,7 @@ Partial Class TestResults
                         ' The slot number advances once per "documents" property, so fileName and
                         ' documentData land in the slot of the result that owns them.
                         iDocument += 1
-                        If Not jReader.Value Is Nothing Then
+                        If jReader.TokenType <> JsonToken.Null Then
                             bHL7Exists = True
                         End If
                     ElseIf currentProp = "requestId" Then
@@ -714,11 +714,11 @@ Partial Class TestResults
                         End If
                     ElseIf currentProp = "fileName" Then
                         If Not jReader.Value Is Nothing Then
-                            asFileNames(iDocument) = jReader.Value.ToString()
+                            asFileNames(iDocument - 1) = jReader.Value.ToString()
                         End If
                     ElseIf currentProp = "documentData" Then
                         If Not jReader.Value Is Nothing Then
-                            asPDFs(iDocument) = System.Convert.FromBase64String(jReader.Value.ToString())
+                            asPDFs(iDocument - 1) = System.Convert.FromBase64String(jReader.Value.ToString())
                         End If
                     ElseIf currentProp = "messageControlId" Then
                         If Not jReader.Value Is Nothing Then
@@ -728,6 +728,8 @@ Partial Class TestResults
                             lstGetResults.Items.Add("Control ID = " & jReader.Value.ToString() & vbCrLf)
                             iIndex += 1
                         End If
+                    ElseIf currentProp = "providerAcctId" Then
+                        provAcctId = jReader.Value.ToString()
                     ElseIf currentProp = "errorMessages" Then
                         ' Check to see if we actually got an error message
                         If jReader.TokenType.ToString().StartsWith("StartArray") Then
@@ -1560,7 +1562,7 @@ Partial Class TestResults
                 ' GetFileName drops any directory part of the name sent by the service. The file
                 ' is written to the current working directory, and the millisecond timestamp gives
                 ' each click its own name.
-                fileName = Path.GetFileName(Me.asFileNames(0)) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
+                fileName = Path.GetFileName(If(Me.IsJaxWsWebService, Me.uResJaxWS.results(0).documents(0).fileName, Me.asFileNames(0))) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
                 Dim fStream As New System.IO.FileStream(fileName, IO.FileMode.OpenOrCreate)
                 Dim binW As New System.IO.BinaryWriter(fStream)
                 binW.Write(doc)
@@ -1604,7 +1606,7 @@ Partial Class TestResults
                     ' child of a result opens the same file.
                     doc = Me.asPDFs(Me.TreeView1.SelectedNode.Parent.Index)
                 End If
-                fileName = Path.GetFileName(Me.asFileNames(Me.TreeView1.SelectedNode.Parent.Index)) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
+                fileName = Path.GetFileName(If(Me.IsJaxWsWebService, Me.uResJaxWS.results(Me.TreeView1.SelectedNode.Parent.Index).documents(Me.TreeView1.SelectedNode.Index).fileName, Me.asFileNames(Me.TreeView1.SelectedNode.Parent.Index))) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
                 Dim fStream As New System.IO.FileStream(fileName, IO.FileMode.OpenOrCreate)
                 Dim binW As New System.IO.BinaryWriter(fStream)
                 binW.Write(doc)

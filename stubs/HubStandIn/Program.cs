@@ -28,6 +28,7 @@ Orders.Map(app);
 Documents.Map(app);
 Compendiums.Map(app);
 Demographics.Map(app);
+LabResults.Map(app);
 app.Run();
 
 // The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).

@@ -2,17 +2,16 @@ Imports System.Reflection
 
 ''' <summary>
 ''' Answers the modal windows that a click opens, from a Windows Forms timer: a message box is
-''' closed with the Answer button (or its only button) and its text kept in Messages; a file
+''' closed with its first button (OK, or Yes) and its text kept in Messages; a file
 ''' dialog gets FileName typed into its name box and is accepted.
 ''' </summary>
 Public Class Modals
     Public ReadOnly Property Messages As New List(Of String)
     Public Property FileName As String
-    Public Property Answer As DialogResult = DialogResult.Yes
 
     ''' <summary>Runs the action while the timer answers what it opens; returns the texts of the message boxes.</summary>
-    Public Shared Function Run(action As Action, Optional fileName As String = Nothing, Optional answer As DialogResult = DialogResult.Yes) As List(Of String)
-        Dim m As New Modals With {.FileName = fileName, .Answer = answer}
+    Public Shared Function Run(action As Action, Optional fileName As String = Nothing) As List(Of String)
+        Dim m As New Modals With {.FileName = fileName}
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, AddressOf m.Tick
         t.Start()
@@ -32,10 +31,7 @@ Public Class Modals
             Dim text = f.GetType().GetField("msgbox_text", flags)
             If text IsNot Nothing Then
                 Messages.Add(CStr(text.GetValue(f)))
-                Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToArray()
-                Dim choice = buttons.FirstOrDefault(Function(b) b.DialogResult = Answer)
-                If choice Is Nothing Then choice = buttons(0)
-                choice.PerformClick()
+                CType(f.GetType().GetField("buttons", flags).GetValue(f), Button())(0).PerformClick()
             ElseIf FileName IsNot Nothing Then
                 Dim name = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                 name.Text = FileName

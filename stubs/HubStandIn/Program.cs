@@ -1,6 +1,6 @@
 // The hub's stand-in: starts the web services the parts call.
 // Arguments: --port N (http on 127.0.0.1, default 8080), --https-port N (https on 127.0.0.1 with
-// the certificate stubs/setup makes in cert/; no https when not given).
+// the certificate stubs/setup makes in /usr/local/share/hub-stand-in; no https when not given).
 using System.Net;
 using System.Security.Cryptography.X509Certificates;
 using HubStandIn;
@@ -31,13 +31,6 @@ Demographics.Map(app);
 LabResults.Map(app);
 app.Run();
 
-// The certificate in the nearest cert/ folder above the program (stubs/HubStandIn/cert).
-static X509Certificate2 Certificate()
-{
-    for (var dir = new DirectoryInfo(AppContext.BaseDirectory); dir != null; dir = dir.Parent)
-    {
-        var crt = Path.Combine(dir.FullName, "cert", "hub.crt");
-        if (File.Exists(crt)) return X509Certificate2.CreateFromPemFile(crt, Path.Combine(dir.FullName, "cert", "hub.key"));
-    }
-    throw new FileNotFoundException("cert/hub.crt not found: run stubs/setup");
-}
+// The certificate stubs/setup makes for this machine.
+static X509Certificate2 Certificate() =>
+    X509Certificate2.CreateFromPemFile("/usr/local/share/hub-stand-in/hub.crt", "/usr/local/share/hub-stand-in/hub.key");

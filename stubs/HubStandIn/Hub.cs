@@ -114,6 +114,19 @@ public sealed class Hl7
 
     /// <summary>The ids among these that have no segment in the message.</summary>
     public List<string> Missing(params string[] ids) => ids.Where(id => !All(id).Any()).ToList();
+
+    /// <summary>Why this is not a message of the given type (e.g. ORU^R01) that starts with MSH,
+    /// holds the required segments and has a control id; none when it is. what names the message
+    /// in the texts ("the order").</summary>
+    public List<string> Errors(string what, string type, params string[] required)
+    {
+        if (Segments.Count == 0) return new() { $"{what} is empty" };
+        var errors = Missing(required).Select(id => $"segment {id} is missing").ToList();
+        if (Segments[0][0] != "MSH") errors.Add($"{what} does not start with MSH");
+        if (!(Type + "^").StartsWith(type + "^")) errors.Add($"MSH-9 message type is '{Type}', expected {type}");
+        if (ControlId == "") errors.Add("MSH-10 message control id is empty");
+        return errors;
+    }
 }
 
 /// <summary>Reading SOAP requests and writing rpc/encoded, document/literal and fault replies.</summary>

@@ -25,15 +25,7 @@ public static class Orders
 
     /// <summary>The validation errors of an order (none when it is an ORM^O01 with MSH, PID, ORC
     /// and OBR and a control id).</summary>
-    static List<string> Check(Hl7 m)
-    {
-        if (m.Segments.Count == 0) return new() { "the order is empty" };
-        var errors = m.Missing("MSH", "PID", "ORC", "OBR").Select(id => $"segment {id} is missing").ToList();
-        if (m.Segments[0][0] != "MSH") errors.Add("the order does not start with MSH");
-        if (!(m.Type + "^").StartsWith("ORM^O01^")) errors.Add($"MSH-9 message type is '{m.Type}', expected ORM^O01");
-        if (m.ControlId == "") errors.Add("MSH-10 message control id is empty");
-        return errors;
-    }
+    static List<string> Check(Hl7 m) => m.Errors("the order", "ORM^O01", "MSH", "PID", "ORC", "OBR");
 
     /// <summary>Checks the order and stores it when it passes: the new transaction uid, or null.</summary>
     static string? Accept(string owner, Hl7 m, List<string> errors)

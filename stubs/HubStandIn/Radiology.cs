@@ -33,13 +33,7 @@ public static class Radiology
         }
         catch (FormatException) { errors.Add("hl7RadiologyResult is not base64"); }
         if (errors.Count == 0 && message.Segments.Count == 0) errors.Add("hl7RadiologyResult is empty");
-        else if (errors.Count == 0)
-        {
-            foreach (var id in message.Missing("MSH", "PID", "OBR", "OBX")) errors.Add($"segment {id} is missing");
-            if (message.Segments[0][0] != "MSH") errors.Add("the message does not start with MSH");
-            if (!(message.Type + "^").StartsWith("ORU^R01^")) errors.Add($"MSH-9 message type is '{message.Type}', expected ORU^R01");
-            if (message.ControlId == "") errors.Add("MSH-10 message control id is empty");
-        }
+        else if (errors.Count == 0) errors.AddRange(message.Errors("the message", "ORU^R01", "MSH", "PID", "OBR", "OBX"));
 
         string id10 = message.ControlId, status, text;
         if (errors.Count == 0)

@@ -181,6 +181,8 @@ Public Class TestCompendiums
                     wResp.Close()
                 End Try
 
+            Else
+                wResp.Close()
             End If
 
         End If

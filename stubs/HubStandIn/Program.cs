@@ -2,6 +2,7 @@
 // Arguments: --port N (http on 127.0.0.1, default 8080), --https-port N (https on 127.0.0.1 with
 // the certificate stubs/setup makes in /usr/local/share/hub-stand-in; no https when not given).
 using System.Net;
+using System.Text.RegularExpressions;
 using System.Security.Cryptography.X509Certificates;
 using HubStandIn;
 
@@ -21,6 +22,9 @@ builder.WebHost.ConfigureKestrel(k =>
     if (httpsPort is int hp) k.Listen(IPAddress.Loopback, hp, l => l.UseHttps(Certificate()));
 });
 var app = builder.Build();
+// A hub takes repeated slashes in a path as one, as when a URL ending in / gets "/rest/..." appended.
+app.Use((context, next) => { context.Request.Path = new PathString(Regex.Replace(context.Request.Path.Value ?? "", "/{2,}", "/")); return next(context); });
+app.UseRouting();
 app.MapGet("/", () => "hub stand-in is up");
 Radiology.Map(app);
 OAuth.Map(app);

@@ -4,7 +4,7 @@ Public Class CompendiumsTests
     Private Shared Function NewForm(Optional password As String = "lab-pass-1") As TestCompendiums.TestCompendiums
         Dim f As New TestCompendiums.TestCompendiums()
         f.Show()
-        f.cboWebServiceURL.Text = Hub.Url.TrimEnd("/"c)
+        f.cboWebServiceURL.Text = Hub.Url
         f.txtUser.Text = "labuser"
         f.txtPassword.Text = password
         Return f
@@ -45,10 +45,14 @@ Public Class CompendiumsTests
     End Sub
 
     <Fact>
-    Public Sub RetrieveSavesTheFile()
+    Public Sub RetrieveSavesTheFileAfterCancelledRetrieves()
         Dim f = NewForm()
         Request(f)
         SelectFile(f, "compendium_full_2024_01.txt")
+        ' A cancelled save must release the reply: two held replies use up the connections to the hub.
+        For i = 1 To 2
+            Assert.Empty(Modals.Run(AddressOf f.btnRetrieve.PerformClick, cancels:=1))
+        Next
         Dim saved = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".txt")
         Assert.Empty(Modals.Run(AddressOf f.btnRetrieve.PerformClick, saved))
         Assert.StartsWith("TEST_CODE|TEST_NAME|SPECIMEN|CONTAINER|STATUS" & vbLf & "1001|Complete Blood Count|", File.ReadAllText(saved))

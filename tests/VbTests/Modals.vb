@@ -3,15 +3,16 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers the modal windows that a click opens, from a Windows Forms timer: a message box is
 ''' closed with its first button (OK, or Yes) and its text kept in Messages; a file
-''' dialog gets FileName typed into its name box and is accepted.
+''' dialog is cancelled while Cancels is above zero, else gets FileName typed into its name box and is accepted.
 ''' </summary>
 Public Class Modals
     Public ReadOnly Property Messages As New List(Of String)
     Public Property FileName As String
+    Public Property Cancels As Integer
 
     ''' <summary>Runs the action while the timer answers what it opens; returns the texts of the message boxes.</summary>
-    Public Shared Function Run(action As Action, Optional fileName As String = Nothing) As List(Of String)
-        Dim m As New Modals With {.FileName = fileName}
+    Public Shared Function Run(action As Action, Optional fileName As String = Nothing, Optional cancels As Integer = 0) As List(Of String)
+        Dim m As New Modals With {.FileName = fileName, .Cancels = cancels}
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, AddressOf m.Tick
         t.Start()
@@ -32,6 +33,9 @@ Public Class Modals
             If text IsNot Nothing Then
                 Messages.Add(CStr(text.GetValue(f)))
                 CType(f.GetType().GetField("buttons", flags).GetValue(f), Button())(0).PerformClick()
+            ElseIf Cancels > 0 Then
+                Cancels -= 1
+                CType(f.CancelButton, Button).PerformClick()
             ElseIf FileName IsNot Nothing Then
                 Dim name = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
                 name.Text = FileName

@@ -83,7 +83,7 @@ public static class Documents
         await Soap.WriteRpc(ctx, request!, Soap.Struct("result", Soap.TypeNamespace(param), "DocumentRoutingResponse",
             Soap.Str("responseCode", code), Soap.Str("responseMsg", text), Soap.Str("responseProperties", null),
             Soap.Str("status", status), Soap.Str("transactionUid", uid),
-            reason == null ? Soap.Str("validationErrors", null) : Soap.StrArray("validationErrors", new[] { reason })));
+            Soap.StrArray("validationErrors", reason == null ? Array.Empty<string>() : new[] { reason })));
     }
 
     /// <summary>The namespace of the service's types, as its Java package names them: for

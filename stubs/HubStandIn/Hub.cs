@@ -175,8 +175,8 @@ public static class Soap
         ? new XElement(name, new XAttribute(Xsi + "nil", "true"))
         : new XElement(name, new XAttribute(Xsi + "type", "xsd:string"), value);
 
-    /// <summary>A soapenc:Array of xsd:string for rpc/encoded replies.</summary>
-    public static XElement StrArray(string name, IReadOnlyCollection<string> items) =>
+    /// <summary>A soapenc:Array of xsd:string for rpc/encoded replies (xsi:nil when there are no items).</summary>
+    public static XElement StrArray(string name, IReadOnlyCollection<string> items) => items.Count == 0 ? Str(name, null) :
         new(name, new XAttribute(Xsi + "type", "soapenc:Array"),
             new XAttribute(Enc + "arrayType", $"xsd:string[{items.Count}]"),
             items.Select(i => Str("item", i)));

@@ -125,7 +125,7 @@ public static class Orders
             Soap.Str("status", found ? "success" : "failure"),
             Soap.Str("messageControlId", m.ControlId),
             Soap.Str("orderTransactionUid", order?.Uid),
-            errors.Count == 0 ? Soap.Str("validationErrors", null) : Soap.StrArray("validationErrors", errors),
+            Soap.StrArray("validationErrors", errors),
             new XElement("orderSupportDocuments", new XAttribute(Soap.Xsi + "type", "soapenc:Array"),
                 new XAttribute(Soap.Enc + "arrayType", $"d:OrderSupportDocument[{docs.Count}]"),
                 new XAttribute(XNamespace.Xmlns + "d", SupportNamespace(ns).NamespaceName), docs)));
@@ -138,7 +138,7 @@ public static class Orders
         Soap.Str("status", uid != null ? "success" : "failure"),
         Soap.Str("messageControlId", m.ControlId == "" ? null : m.ControlId),
         Soap.Str("orderTransactionUid", uid),
-        errors.Count == 0 ? Soap.Str("validationErrors", null) : Soap.StrArray("validationErrors", errors),
+        Soap.StrArray("validationErrors", errors),
     };
 
     /// <summary>The documents' type namespace: the request types' namespace with its last part

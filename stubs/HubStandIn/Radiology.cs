@@ -51,6 +51,6 @@ public static class Radiology
         await Soap.WriteRpc(ctx, request!, Soap.Struct("result", Soap.TypeNamespace(param), "RadiologyResultResponse",
             Soap.Str("responseMsg", text), Soap.Str("status", status),
             Soap.Str("messageControlId", id10 == "" ? null : id10),
-            errors.Count == 0 ? Soap.Str("validationErrors", null) : Soap.StrArray("validationErrors", errors)));
+            Soap.StrArray("validationErrors", errors)));
     }
 }

@@ -25,7 +25,7 @@ Public Class frmTestOrders
 
     End Sub
 
-    Private Const PRODUCTION_URL As String = "https://hubvelocity.dev.labvendor.example"
+    Private Const PRODUCTION_URL As String = "https://hubvelocity.dev.labvendor.example/"
     Private Const PRODUCTION_URL_WELTEDOR As String = "https://hubservices.labhub.example/"
 
 #Region "Hub Error Conditions"

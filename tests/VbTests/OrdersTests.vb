@@ -51,4 +51,16 @@ Public Class OrdersTests
         Assert.Equal("", f.txtResults.Text)
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub AsksBeforeSendingToProductionAndStopsOnNo()
+        Dim f As New TestOrders.frmTestOrders()
+        f.Show()
+        f.cboWebServiceURL.Text = "https://hubvelocity.dev.labvendor.example"
+        f.txtOrdersHL7Message.Text = ORDER
+        Assert.Equal({"You are going to be accessing the production system.  Are you sure you want to do this?"},
+                     Modals.Run(AddressOf f.btnSendOrder.PerformClick, answer:=1))
+        Assert.Equal("", f.txtResults.Text)
+        f.Close()
+    End Sub
 End Class

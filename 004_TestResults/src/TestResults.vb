@@ -93,10 +93,9 @@ Partial Class TestResults
         ' unacknowledged-results prompt above has read that flag.
         ClearResults()
 
-        ' The box must not be empty: a start index of -1 makes Substring throw, and this line is
-        ' outside any Try. Service paths are appended without a leading "/", so the base must end
-        ' in one. It must also end in one before the production comparison below.
-        If cboWebServiceURL.Text.Substring(cboWebServiceURL.Text.Length - 1, 1) <> "/" Then
+        ' Service paths are appended without a leading "/", so the base must end in one. It must
+        ' also end in one before the production comparison below.
+        If Not cboWebServiceURL.Text.EndsWith("/") Then
             cboWebServiceURL.Text = cboWebServiceURL.Text & "/"
         End If
         ' This is an exact, case-sensitive match against the two constants, so only those forms of
@@ -110,18 +109,22 @@ Partial Class TestResults
 
         ' The tests compare exact item texts. If neither matches, nothing is retrieved and no
         ' message appears.
-        If Me.IsJaxWsWebService Then
-            ProcessResultRetrievalServiceCall()
-        ElseIf Me.IsJaxRsWebService Then
-            ProcessJaxRsResultRetrievalServiceCall()
-        End If
+        Try
+            If Me.IsJaxWsWebService Then
+                ProcessResultRetrievalServiceCall()
+            ElseIf Me.IsJaxRsWebService Then
+                ProcessJaxRsResultRetrievalServiceCall()
+            End If
+        Catch ex As Exception
+            MsgBox("Error Retrieving Results" & vbCrLf & "Details: " & ex.Message, MsgBoxStyle.OkOnly, "Processing Error")
+        End Try
 
         Me.Cursor = Cursors.Default
 
     End Sub
 
     Private Sub btnGetProviderAccounts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGetProviderAccounts.Click
-        If cboWebServiceURL.Text.Substring(cboWebServiceURL.Text.Length - 1, 1) <> "/" Then
+        If Not cboWebServiceURL.Text.EndsWith("/") Then
             cboWebServiceURL.Text = cboWebServiceURL.Text & "/"
         End If
 
@@ -145,8 +148,7 @@ Partial Class TestResults
     ''' <summary>
     ''' A new token is requested for every service call; nothing is cached. An empty string comes
     ''' back when no access_token string appears, and the caller then sends "Bearer " alone. A
-    ''' non-JSON body makes the reader throw to the caller. Callers at 2264 and 2604 are outside any
-    ''' Try.
+    ''' non-JSON body makes the reader throw to the caller.
     ''' </summary>
     Private Function GetAccessToken() As String
 
@@ -251,8 +253,7 @@ Partial Class TestResults
                 Else
                     ' The JAX-WS refresh adds DisplayableProviderAccount objects, which
                     ' ProcessResultRetrievalServiceCall casts back. The JAX-RS refresh adds
-                    ' strings instead, so the list's item type follows the service used for the
-                    ' last refresh.
+                    ' strings instead, and switching the service empties the list.
                     Dim providerAccountList() As Global.TestResults.ResultsRetrievalWebService.providerAccount = uRes.providerAccounts
 
                     If Not providerAccountList Is Nothing Then
@@ -1565,11 +1566,14 @@ Partial Class TestResults
                 fileName = Path.GetFileName(If(Me.IsJaxWsWebService, Me.uResJaxWS.results(0).documents(0).fileName, Me.asFileNames(0))) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
                 Dim fStream As New System.IO.FileStream(fileName, IO.FileMode.OpenOrCreate)
                 Dim binW As New System.IO.BinaryWriter(fStream)
-                binW.Write(doc)
-                binW.Close()
-                ' OpenOrCreate writes from the start of the file, and the timestamp in the name
-                ' keeps each write to a new file.
-                fStream.Close()
+                Try
+                    binW.Write(doc)
+                Finally
+                    binW.Close()
+                    ' OpenOrCreate writes from the start of the file, and the timestamp in the
+                    ' name keeps each write to a new file.
+                    fStream.Close()
+                End Try
 
                 txtHL7.Visible = False
 
@@ -1609,9 +1613,12 @@ Partial Class TestResults
                 fileName = Path.GetFileName(If(Me.IsJaxWsWebService, Me.uResJaxWS.results(Me.TreeView1.SelectedNode.Parent.Index).documents(Me.TreeView1.SelectedNode.Index).fileName, Me.asFileNames(Me.TreeView1.SelectedNode.Parent.Index))) & "_" & Date.Now.ToString("yyyy-MM-dd-HH-mm-ss-fff") & ".pdf"
                 Dim fStream As New System.IO.FileStream(fileName, IO.FileMode.OpenOrCreate)
                 Dim binW As New System.IO.BinaryWriter(fStream)
-                binW.Write(doc)
-                binW.Close()
-                fStream.Close()
+                Try
+                    binW.Write(doc)
+                Finally
+                    binW.Close()
+                    fStream.Close()
+                End Try
 
                 txtHL7.Visible = False
 
@@ -2091,7 +2098,7 @@ Partial Class TestResults
 
         ' Set the URI to the web service location, ie. the web service implementation.
         ResultsRetrievalService.Url = cboWebServiceURL.Text & "hub-ws-resource-server/oauth2/results/retrieval/service"
-        ' The token call is outside any Try; a failure there leaves this method.
+        ' The token call is outside the Try blocks below; a failure there leaves this method.
         ResultsRetrievalService.setToken(GetAccessToken())
 
         Dim uRes As Global.TestResults.ResultsRetrievalWebService.retrieveResultsResponse
@@ -2108,9 +2115,8 @@ Partial Class TestResults
         Dim iIndex As Integer
         Dim iNewIndex As Integer = 0
         For Each iIndex In lstProviderAccts.CheckedIndices
-            ' This cast needs items added by the JAX-WS refresh. The JAX-RS refresh adds plain
-            ' strings, which fail here, and this loop is outside any Try. Refresh the accounts
-            ' after switching services.
+            ' This cast needs items added by the JAX-WS refresh. Switching services empties the
+            ' list, so its items come from this service's refresh.
             Dim PA As DisplayableProviderAccount = CType(lstProviderAccts.Items.Item(iIndex), DisplayableProviderAccount)
             reqProvAccts(iNewIndex) = New ResultsRetrievalWebService.providerAccount
 
@@ -2464,8 +2470,7 @@ Partial Class TestResults
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim provider(lstProviderAccts.CheckedIndices.Count - 1) As String
         ' Checked items are read as strings in the "Name=<...> Provider=<...>" form that
-        ' getReplyText produces. Items added by the JAX-WS refresh are DisplayableProviderAccount
-        ' objects and fail this conversion. Nothing in this method catches that.
+        ' getReplyText produces. Switching services empties the list, so no JAX-WS item is left.
         Dim providerAccount(lstProviderAccts.CheckedIndices.Count - 1) As String
         Dim maxMessages As String = txtMaxMsgs.Text
 
@@ -2690,6 +2695,8 @@ Partial Class TestResults
     Private Sub cboWebServiceSelection_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboWebServiceSelection.SelectedIndexChanged
 
         ClearResults()
+        ' The listed accounts are the previous service's items, which this one cannot read.
+        lstProviderAccts.Items.Clear()
 
         ' Both entries in the service list satisfy this test, so with the current items the search
         ' type, date and Get More controls stay hidden.

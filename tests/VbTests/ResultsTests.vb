@@ -162,4 +162,15 @@ Public Class ResultsTests
                       "1 HL7 message was acknowledged."}, Modals.Run(AddressOf g.btnAckResults.PerformClick))
         g.Close()
     End Sub
+
+    <Fact>
+    Public Sub SwitchingServiceLeavesNoAccountOfTheOther()
+        For Each service In {WS, RS}
+            Dim f = Open(If(service = WS, RS, WS), "HL7", "RV2001")
+            f.cboWebServiceSelection.SelectedItem = service
+            Assert.Equal({If(service = WS, "*** SOAP Exception on getResults ***" & vbCrLf & "Message: <", "Error Retrieving Results" & vbCrLf & "Details: ") &
+                          "no provider accounts were asked for" & If(service = WS, ">", "")}, GetResults(f))
+            f.Close()
+        Next
+    End Sub
 End Class

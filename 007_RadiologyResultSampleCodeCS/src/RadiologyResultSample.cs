@@ -83,9 +83,10 @@ namespace RadiologyResultSampleCodeCS
 				}
 				catch(System.Web.Services.Protocols.SoapException SoapExc)
 				{
-					// Server faults carry their text in the SOAP detail element; bare newlines are
-					// widened to CRLF so the console prints them as separate lines.
-					strErrMsg = SoapExc.Detail.InnerText.Replace("\n", "\r\n");
+					// Server faults carry their text in the SOAP detail element; a fault without one
+					// has only its message. Bare newlines are widened to CRLF so the console prints
+					// them as separate lines.
+					strErrMsg = (SoapExc.Detail != null ? SoapExc.Detail.InnerText : SoapExc.Message).Replace("\n", "\r\n");
 					System.Console.Write(strErrMsg);
 				}
 

@@ -81,16 +81,18 @@ Public Class PatientDemographicClient
 
     Public Function sendRealTime(ADTMessage As String) As String
 
-        Dim Result As String = ""
+        Dim Result As String = Nothing
         Dim path As String = mWebServiceURL & submitRealTimeADTMessage
 
         Try
-            ' An empty message leaves ADT_MESSAGE as it was, so the body carries the last message
-            ' sent through this instance. A Nothing message throws and ends in the general Catch.
+            ' An empty message is sent empty, not as the last message sent through this
+            ' instance. A Nothing message throws and ends in the general Catch.
             If ADTMessage.Length > 0 Then
                 ' VB does not interpret escapes, so this removes the two-character text
                 ' backslash-n, not line feeds.
                 ADT_MESSAGE = ADTMessage.Replace("\n", "")
+            Else
+                ADT_MESSAGE = ""
             End If
 
             ' Base64 holds no quote or backslash, so plain concatenation still yields valid JSON.
@@ -113,7 +115,10 @@ Public Class PatientDemographicClient
             request.AddHeader("Authorization", "Bearer " & GetAccessToken)
             request.AddParameter("application/json", body, ParameterType.RequestBody)
 
-            Result = client.Execute(request).Content
+            ' A failed connection or a timeout comes back in the response instead of being thrown.
+            Dim response As IRestResponse = client.Execute(request)
+            If response.ErrorException IsNot Nothing Then Throw response.ErrorException
+            Result = response.Content
 
         Catch ex As WebException
             ' These cases match only the exact English message text; any other wording falls to
@@ -137,8 +142,8 @@ Public Class PatientDemographicClient
         If Not Result Is Nothing Then
             System.Console.WriteLine(Result)
         Else
-            System.Console.WriteLine("Failed to properly call submitBatchADTMessage WebService method.")
-            Result &= "Failed to properly call submitBatchADTMessage WebService method." & vbNewLine
+            System.Console.WriteLine("Failed to properly call submitRealTimeADTMessage WebService method.")
+            Result &= "Failed to properly call submitRealTimeADTMessage WebService method." & vbNewLine
         End If
 
         Return Result
@@ -146,12 +151,14 @@ Public Class PatientDemographicClient
 
     Public Function sendBatchMode(ADTMessage As String) As String
 
-        Dim Result As String = ""
+        Dim Result As String = Nothing
         Dim path As String = mWebServiceURL & submitBatchADTMessage
 
         Try
             If ADTMessage.Length > 0 Then
                 ADT_MESSAGE = ADTMessage.Replace("\n", "")
+            Else
+                ADT_MESSAGE = ""
             End If
 
             Dim body As String = "{" & Chr(34) & "adtMessage" & Chr(34) & ":" & Chr(34)
@@ -168,7 +175,10 @@ Public Class PatientDemographicClient
             request.AddHeader("Authorization", "Bearer " & GetAccessToken)
             request.AddParameter("application/json", body, ParameterType.RequestBody)
 
-            Result = client.Execute(request).Content
+            ' A failed connection or a timeout comes back in the response instead of being thrown.
+            Dim response As IRestResponse = client.Execute(request)
+            If response.ErrorException IsNot Nothing Then Throw response.ErrorException
+            Result = response.Content
 
         Catch ex As WebException
             Select Case ex.Message

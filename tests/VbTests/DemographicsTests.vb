@@ -41,4 +41,30 @@ Public Class DemographicsTests
         Assert.StartsWith("{""status"":""failure"",""responseMsg"":""No bearer token was sent""}Request Time: ",
                           Send(Function(f) f.btnSendRealTime, Adt("ADT^A04", "RT3"), "wrong"))
     End Sub
+
+    <Fact>
+    Public Sub UnreachableHubIsReportedOnEachSend()
+        Dim closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        closed.Start()
+        Dim url = "http://127.0.0.1:" & CType(closed.LocalEndpoint, Net.IPEndPoint).Port & "/"
+        closed.Stop()
+        For Each name In {"RealTime", "Batch"}
+            Dim f As New TestPatientDemographics.frmTestPatientDemographics()
+            f.Show()
+            f.cboWebServiceURL.Text = url
+            f.txtADTMessage.Text = Adt("ADT^A04", "RT5")
+            Dim button = If(name = "RealTime", f.btnSendRealTime, f.btnSendBatchMode)
+            Assert.StartsWith("Error Sending Order" & vbCrLf & "Details: ", Assert.Single(Modals.Run(AddressOf button.PerformClick)))
+            Assert.StartsWith("Failed to properly call submit" & name & "ADTMessage WebService method." & vbCrLf & "Request Time: ", f.txtResults.Text)
+            f.Close()
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub EmptyMessageIsNotTheLastOneSentAgain()
+        Dim client As New TestPatientDemographics.PatientDemographicClient("lab-client", "lab-secret-1", Hub.Url)
+        Assert.Contains("accepted for patient DOE^JANE", client.sendRealTime(Adt("ADT^A04", "RT4")))
+        Assert.Contains("ADT message refused: the message is empty", client.sendRealTime(""))
+        Assert.Contains("""errors"":[""the batch holds no message""]", client.sendBatchMode(""))
+    End Sub
 End Class

@@ -244,9 +244,12 @@ Public Class frmTestOrders
                     ' Collapses CRLF to CR so the file holds HL7 segment separators.
                     Dim msg As String = Replace(txtOrdersHL7Message.Text, vbCrLf, vbCr)
 
-                    wtr.Write(msg)
-                    wtr.Close()
-                    myStream.Close()
+                    Try
+                        wtr.Write(msg)
+                    Finally
+                        wtr.Close()
+                        myStream.Close()
+                    End Try
                 End If
             End If
         Catch Ex As Exception

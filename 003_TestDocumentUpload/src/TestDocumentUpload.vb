@@ -362,9 +362,12 @@ Public Class TestDocumentUpload
                 If writer IsNot Nothing Then
                     Dim myStream As StreamWriter = New StreamWriter(writer)
                     Dim transXml As String = Replace(txtBoxTranscriptionMsg.Text, vbCrLf, Chr(13)) 'Clean up way the transcription xml is formated on the form
-                    myStream.Write(transXml)
-                    myStream.Close()
-                    writer.Close()
+                    Try
+                        myStream.Write(transXml)
+                    Finally
+                        myStream.Close()
+                        writer.Close()
+                    End Try
                 End If
             End If
         Catch ex As Exception

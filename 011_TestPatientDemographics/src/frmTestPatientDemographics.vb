@@ -33,9 +33,12 @@ Partial Public Class frmTestPatientDemographics
                     ' The text box holds CRLF line breaks; the file is written with CR only, as
                     ' HL7 segments are separated by CR.
                     Dim sADT As String = Replace(txtADTMessage.Text, vbCrLf, vbCr)
-                    myStreamWriter.Write(sADT)
-                    myStreamWriter.Close()
-                    myStream.Close()
+                    Try
+                        myStreamWriter.Write(sADT)
+                    Finally
+                        myStreamWriter.Close()
+                        myStream.Close()
+                    End Try
                 End If
             End If
         Catch ex As Exception

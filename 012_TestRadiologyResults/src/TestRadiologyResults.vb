@@ -120,9 +120,12 @@ Public Class TestRadiologyResults
                     Dim stmWriter As New IO.StreamWriter(myStream)
                     ' StreamWriter writes UTF-8 here, not the ANSI code page used when sending.
                     Dim strOutput As String = Replace(txtHL7.Text, vbCrLf, vbCr)
-                    stmWriter.Write(strOutput)
-                    stmWriter.Close()
-                    myStream.Close()
+                    Try
+                        stmWriter.Write(strOutput)
+                    Finally
+                        stmWriter.Close()
+                        myStream.Close()
+                    End Try
                 End If
             End If
 

@@ -57,8 +57,8 @@ namespace RadiologyResultSampleCodeCS
 
 			if (objService != null)
 			{
-				// This stays null when construction of the request or the call throws, and then
-				// the failure branch below reports it.
+				// This stays null when the call ends in a SOAP fault, and then the failure branch
+				// below reports it.
 				RadiologyResultResponse objServiceReply = null;
 				RadiologyResult objRadiologyResult = null;
 				string strErrMsg;

@@ -47,17 +47,17 @@ namespace RetrieveResultsRestSampleCodeCS
             request.Credentials = new NetworkCredential(USERNAME, PASSWORD);
 
             // Write the content, retrieveResults method to process
-            String responseContent = "{\"resultServiceType\":\"hl7\",\"providerAccounts\":[{\"providerAccountName\":\"DYNAMIC_TEST\",\"providerName\":\"DYNAMIC_TEST\"}],\"requestParameters\":[{\"parameterName\":\"maxMessages\",\"parameterValue\":\"1\"}]}";
+            String requestContent = "{\"resultServiceType\":\"hl7\",\"providerAccounts\":[{\"providerAccountName\":\"DYNAMIC_TEST\",\"providerName\":\"DYNAMIC_TEST\"}],\"requestParameters\":[{\"parameterName\":\"maxMessages\",\"parameterValue\":\"1\"}]}";
 
             Console.Write("\nRequest getResults :\n");
-            Console.Write(responseContent);
+            Console.Write(requestContent);
 
             try
             {
                 requestStream = request.GetRequestStream();
                 // The body must be fully written and the stream closed before GetResponse is
                 // called, or the request is not sent.
-                requestStream.Write(Encoding.UTF8.GetBytes(responseContent), 0, responseContent.Length);
+                requestStream.Write(Encoding.UTF8.GetBytes(requestContent), 0, requestContent.Length);
             }
             finally
             {

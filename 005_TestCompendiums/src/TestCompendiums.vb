@@ -3,12 +3,12 @@ Option Compare Text
 Imports Newtonsoft.Json
 
 ''' <summary>
-''' Test form for the compendium service. Each button sends one GET to the chosen base URL plus a
+''' Test form for the compendium service. Each button but Close sends one GET to the chosen base URL plus a
 ''' path.
 ''' </summary>
 Public Class TestCompendiums
 
-    Private currentRetrieveFileName As String = "" 'holds the last file name listed in the list of files to retrieve
+    Private currentRetrieveFileName As String = "" 'holds the file name of the entry last selected in the lists of files to retrieve
 
     Private Const PRODUCTION_URL As String = "https://hubservices.privalix.com"
     Private Const CERT_URL As String = "https://cert.hub.sydenia.com"

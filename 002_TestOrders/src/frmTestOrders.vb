@@ -318,20 +318,20 @@ Public Class frmTestOrders
     End Sub
 
     Private Sub frmTestOrders_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        Dim EditWidth As Integer
+        Dim EditHeight As Integer
 
         ' We will now calculate these two text boxes to share the same height
-        EditWidth = CInt((Me.btnClose.Top - Me.lblResults.Height - Me.btnSendOrder.Height - Me.lblHL7Message.Top - Me.lblHL7Message.Width + 40) / 2)
+        EditHeight = CInt((Me.btnClose.Top - Me.lblResults.Height - Me.btnSendOrder.Height - Me.lblHL7Message.Top - Me.lblHL7Message.Width + 40) / 2)
 
-        Me.txtOrdersHL7Message.Height = EditWidth
+        Me.txtOrdersHL7Message.Height = EditHeight
 
-        Me.btnSendOrder.Top = Me.txtOrdersHL7Message.Top + EditWidth + 10
+        Me.btnSendOrder.Top = Me.txtOrdersHL7Message.Top + EditHeight + 10
         Me.chkValidateOnly.Top = Me.btnSendOrder.Top
 
         Me.lblResults.Top = Me.btnSendOrder.Top + Me.btnSendOrder.Height + 10
         Me.txtResults.Top = Me.lblResults.Top + Me.lblResults.Height
 
-        Me.txtResults.Height = EditWidth
+        Me.txtResults.Height = EditHeight
     End Sub
 
     Private Sub TxtPassword_TextChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtPassword.TextChanged

@@ -218,7 +218,7 @@ Public Class frmTestOrders
         End Try
     End Function
 
-    Private Sub cboWebServiceSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboWebServiceSelection.SelectedValueChanged
+    Private Sub cboWebServiceSelection_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboWebServiceSelection.SelectedValueChanged
         ' Both listed endpoints reject validation, so the box is cleared as well as disabled. Any
         ' other selection enables it again.
         If cboWebServiceSelection.Text = "Order Service (JAX-WS)" Or cboWebServiceSelection.Text = "Order Service (JAX-RS)" Then

@@ -46,7 +46,7 @@ Public Class frmTestOrders
 
             'Adds a ending slash to the end of the URL  if it does not exist for that connection
             'Bug# 12354 if no ending slash is appended to the URL, client cannot be connected to cert but it can connect to production.
-            If cboWebServiceURL.Text.Substring(CType(cboWebServiceURL.Text.Length - 1, Integer), 1) <> "/" Then
+            If cboWebServiceURL.Text.Substring(cboWebServiceURL.Text.Length - 1, 1) <> "/" Then
                 cboWebServiceURL.Text = cboWebServiceURL.Text & "/"
             End If
 
@@ -92,7 +92,7 @@ Public Class frmTestOrders
                 endTime = Now.Ticks
                 ' Ticks are 100 ns units, so dividing by 10000 gives milliseconds; 25,000,000
                 ' ticks shows as 2500 ms.
-                txtResults.Text = txtResults.Text & "Request Time: " & CStr(CDbl(endTime - startTime) / 10000) & " ms."
+                txtResults.Text = txtResults.Text & "Request Time: " & CStr((endTime - startTime) / 10000) & " ms."
             ElseIf cboWebServiceSelection.Text = "Order Service (JAX-RS)" Then
                 Dim httpWebReply As String
                 submittedMessage = txtOrdersHL7Message.Text.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)

@@ -92,7 +92,7 @@ Public Class frmTestOrders
                 endTime = Now.Ticks
                 ' Ticks are 100 ns units, so dividing by 10000 gives milliseconds; 25,000,000
                 ' ticks shows as 2500 ms.
-                txtResults.Text = txtResults.Text & "Request Time: " & CStr((endTime - startTime) / 10000) & " ms."
+                txtResults.Text = txtResults.Text & "Request Time: " & CStr((endTime - startTime) / TimeSpan.TicksPerMillisecond) & " ms."
             ElseIf cboWebServiceSelection.Text = "Order Service (JAX-RS)" Then
                 Dim httpWebReply As String
                 submittedMessage = txtOrdersHL7Message.Text.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)

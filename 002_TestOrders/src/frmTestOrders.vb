@@ -120,10 +120,9 @@ Public Class frmTestOrders
             End If
         Catch err As WebException
             'handle errors
-            Dim errorText As String = err.Message
             ' Only the exact message texts above match; any other wording falls through to Case
             ' Else.
-            Select Case errorText
+            Select Case err.Message
                 Case EXCEPTION_FORBIDDEN
                     MsgBox("The Web Host URL or the Web Service Endpoint is incorrect. For example, in the certification environment, enter http://cert.hub.labportal.example/" & vbCrLf & "Details: " & err.Message, MsgBoxStyle.OkOnly, "Orders Client")
 
@@ -177,8 +176,7 @@ Public Class frmTestOrders
     Private Function encodePayload(ByVal payload As Byte()) As Byte()
         ' Base64 output is ASCII only, so Encoding.Default yields one byte per character; 3
         ' payload bytes become 4 bytes.
-        Dim stringPayload As String = Convert.ToBase64String(payload)
-        Return Encoding.Default.GetBytes(stringPayload)
+        Return Encoding.Default.GetBytes(Convert.ToBase64String(payload))
     End Function
 
     Private Function getRestWebRequest() As WebRequest

@@ -348,7 +348,7 @@ Public Class frmTestOrders
         ''' Adds the bearer token to every SOAP request this proxy sends. setToken must be called
         ''' before submitOrder.
         ''' </summary>
-        Protected Overrides Function [GetWebRequest](ByVal address As Uri) As WebRequest
+        Protected Overrides Function GetWebRequest(ByVal address As Uri) As WebRequest
             Dim webRequest As HttpWebRequest = CType(MyBase.GetWebRequest(address), HttpWebRequest)
             webRequest.Headers.Add("Authorization", "Bearer " & token)
 

@@ -285,7 +285,7 @@ Partial Class TestResults
                 ' GetResponse throws WebException for error status codes, which the handler below
                 ' reports by message text.
                 Dim response As HttpWebResponse = request.GetResponse()
-                getReplyText(response)
+                responseProviderAccounts(response)
 
             End If
 
@@ -321,7 +321,7 @@ Partial Class TestResults
     ''' Provider=&lt;...&gt;", which ProcessJaxRsResultRetrievalServiceCall parses back. The
     ''' response is closed even if parsing throws.
     ''' </summary>
-    Private Sub getReplyText(response As HttpWebResponse)
+    Private Sub responseProviderAccounts(response As HttpWebResponse)
         Dim replyText As String = ""
 
         Try
@@ -2470,7 +2470,7 @@ Partial Class TestResults
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         Dim provider(lstProviderAccts.CheckedIndices.Count - 1) As String
         ' Checked items are read as strings in the "Name=<...> Provider=<...>" form that
-        ' getReplyText produces. Switching services empties the list, so no JAX-WS item is left.
+        ' responseProviderAccounts produces. Switching services empties the list, so no JAX-WS item is left.
         Dim providerAccount(lstProviderAccts.CheckedIndices.Count - 1) As String
         Dim maxMessages As String = txtMaxMsgs.Text
 

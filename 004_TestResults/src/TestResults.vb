@@ -1642,7 +1642,7 @@ Partial Class TestResults
     ''' </summary>
     Private Sub lstGetResults_ItemCheck(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles lstGetResults.ItemCheck
 
-        Dim iIndex As Integer
+        Dim iCheckedCount As Integer
 
         Try
             ''''''''''''''''''''''''''''''
@@ -1659,21 +1659,21 @@ Partial Class TestResults
             ''''''''''''''''''''''''''''''
 
             ' Will keep track of the number that are going to be checked
-            iIndex = lstGetResults.CheckedIndices.Count
+            iCheckedCount = lstGetResults.CheckedIndices.Count
 
             ' If going from unchecked to checked, add one to the count
             If e.NewValue = CheckState.Checked Then
                 ' ItemCheck fires before CheckedIndices changes, so the count is corrected by the
                 ' pending value. For example, 2 already checked plus this item being checked gives
                 ' 3, and the button is enabled.
-                iIndex += 1
+                iCheckedCount += 1
 
                 ' Otherwise, if unchecking the item, subtract one
             ElseIf e.NewValue = CheckState.Unchecked Then
-                iIndex -= 1
+                iCheckedCount -= 1
             End If
 
-            btnAckResults.Enabled = (iIndex > 0)
+            btnAckResults.Enabled = (iCheckedCount > 0)
 
         Catch ex As Exception
             MsgBox("Error selecting item:" & vbCrLf & ex.Message, MsgBoxStyle.OkOnly Or MsgBoxStyle.OkOnly, "Results Client")

@@ -1978,7 +1978,7 @@ Partial Class TestResults
     ''' Acknowledge button then follows the count of checked nodes.
     ''' </summary>
     Private Sub TreeView1_AfterCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterCheck
-        Dim observation As TreeNode
+        Dim child As TreeNode
         Dim pdf As TreeNode
 
         ' Checked changes made in code arrive with TreeViewAction.Unknown. This guard keeps the
@@ -1988,8 +1988,8 @@ Partial Class TestResults
 
             ' Children copy the parent's new state, whether on or off.
             If Not e.Node.Nodes.Count = 0 Then
-                For Each observation In e.Node.Nodes
-                    observation.Checked = e.Node.Checked
+                For Each child In e.Node.Nodes
+                    child.Checked = e.Node.Checked
                 Next
             End If
 

@@ -943,7 +943,6 @@ Partial Class TestResults
 
         Dim itemHL7Data As New ResultsRetrievalWebService.hl7Message
         Dim sControlId As String
-        Dim sMessage As String
         Dim by As Byte()
         Dim sEncodedMessage As String
         Dim iCount As Integer = 0
@@ -955,7 +954,6 @@ Partial Class TestResults
             ' We find the matching message based on control ID.
 
             ''''''''''''''''''''''''''''''
-            sMessage = System.Text.Encoding.UTF8.GetString(by)
 
             ''''''''''''''''''''''''''''''
             ' Write the next request
@@ -1578,7 +1576,6 @@ Partial Class TestResults
                 txtHL7.Visible = False
 
                 ' Open the written PDF file
-                Dim myProcess As New Process
                 ' This opens the file with whatever program the shell associates with .pdf.
                 Process.Start(fileName)
 
@@ -1623,7 +1620,6 @@ Partial Class TestResults
                 txtHL7.Visible = False
 
                 ' Open the written PDF file
-                Dim myProcess As New Process
                 Process.Start(fileName)
 
             Else
@@ -2490,7 +2486,6 @@ Partial Class TestResults
                     ' provider starts 10 characters after "Provider=" (its 9 letters plus "<"), at
                     ' index 23, and runs to the last ">" at 26, giving "LAB". An account name that
                     ' contains ">" is therefore cut at that character.
-                    Dim iNdxAcct As Integer = sVal.LastIndexOf(6)
                     providerAccount(iNewIndex) = sVal.Substring(6, iNdxGT - 6)
                 End If
                 Dim iNdxProv As Integer = sVal.LastIndexOf(">")

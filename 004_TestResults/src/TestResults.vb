@@ -234,7 +234,6 @@ Partial Class TestResults
                 ResultsRetrievalService.setToken(GetAccessToken())
 
                 Dim uRes As Global.TestResults.ResultsRetrievalWebService.retrieveResultsResponse
-                uRes = New Global.TestResults.ResultsRetrievalWebService.retrieveResultsResponse
 
                 '    Invoke the service
                 '    Note that even though the service is invoked like a local method call,
@@ -941,7 +940,7 @@ Partial Class TestResults
         requestString += """"
         requestString += ":["
 
-        Dim itemHL7Data As New ResultsRetrievalWebService.hl7Message
+        Dim itemHL7Data As ResultsRetrievalWebService.hl7Message
         Dim sControlId As String
         Dim by As Byte()
         Dim sEncodedMessage As String

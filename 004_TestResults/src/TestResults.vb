@@ -421,8 +421,7 @@ Partial Class TestResults
                         ''''''''''''''''''''''''''''''
                         ' The "message" itself is base64 encoded.  So Base64 decode it.
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        Dim newMsg As String = ASCIIEncoding.UTF8.GetString(newByte)
-                        listHL7Messages.Add(newMsg)
+                        listHL7Messages.Add(ASCIIEncoding.UTF8.GetString(newByte))
                         ' Messages are Base64-decoded and then read as UTF-8. The count is taken
                         ' from decoded messages, not from controlId entries.
                         iResultCount += 1
@@ -569,8 +568,7 @@ Partial Class TestResults
                         ''''''''''''''''''''''''''''''
                         ' The "message" itself is base64 encoded.  So Base64 decode it.
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        Dim newMsg As String = ASCIIEncoding.UTF8.GetString(newByte)
-                        listHL7Messages.Add(newMsg)
+                        listHL7Messages.Add(ASCIIEncoding.UTF8.GetString(newByte))
                         ''''''''''''''''''''''''''''''
                         iResultCount += 1
                     ElseIf currentProp = "fileName" Then
@@ -810,8 +808,7 @@ Partial Class TestResults
                     ElseIf currentProp = "message" Then
                         replyText = currentProp & " : "
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        Dim newMsg As String = ASCIIEncoding.UTF8.GetString(newByte)
-                        asHL7Messages(iIndex) = newMsg
+                        asHL7Messages(iIndex) = ASCIIEncoding.UTF8.GetString(newByte)
                         iIndex += 1
                     ElseIf currentProp = "controlId" Then
                         replyText += currentProp & " : "
@@ -2209,9 +2206,7 @@ Partial Class TestResults
 
                 For Each resultItem In uRes.results
                     HL7Message = resultItem.HL7Message
-                    Dim by() As Byte = HL7Message.message
-                    Dim sMsg As String = System.Text.Encoding.UTF8.GetString(by)
-                    asHL7Messages(iNdx) = sMsg
+                    asHL7Messages(iNdx) = System.Text.Encoding.UTF8.GetString(HL7Message.message)
                     ' The control id is only listed; acknowledgement regenerates ack messages from
                     ' asHL7Messages.
                     lstGetResults.Items.Add("Control ID = " & HL7Message.controlId)
@@ -2664,9 +2659,7 @@ Partial Class TestResults
         ReDim asResultIds((resultArray.Length - 1))
 
         For Each aResult In resultArray
-            Dim by() As Byte = aResult.HL7Message.message
-            Dim sMsg As String = System.Text.Encoding.UTF8.GetString(by)
-            asHL7Messages(iNdx) = sMsg
+            asHL7Messages(iNdx) = System.Text.Encoding.UTF8.GetString(aResult.HL7Message.message)
             asResultIds(iNdx) = aResult.resultId
             Dim treeNodeResults As New TreeNode
             treeNodeResults.Text = "Result ID = " & aResult.resultId

@@ -421,7 +421,7 @@ Partial Class TestResults
                         ''''''''''''''''''''''''''''''
                         ' The "message" itself is base64 encoded.  So Base64 decode it.
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        listHL7Messages.Add(ASCIIEncoding.UTF8.GetString(newByte))
+                        listHL7Messages.Add(System.Text.Encoding.UTF8.GetString(newByte))
                         ' Messages are Base64-decoded and then read as UTF-8. The count is taken
                         ' from decoded messages, not from controlId entries.
                         iResultCount += 1
@@ -568,7 +568,7 @@ Partial Class TestResults
                         ''''''''''''''''''''''''''''''
                         ' The "message" itself is base64 encoded.  So Base64 decode it.
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        listHL7Messages.Add(ASCIIEncoding.UTF8.GetString(newByte))
+                        listHL7Messages.Add(System.Text.Encoding.UTF8.GetString(newByte))
                         ''''''''''''''''''''''''''''''
                         iResultCount += 1
                     ElseIf currentProp = "fileName" Then
@@ -808,7 +808,7 @@ Partial Class TestResults
                     ElseIf currentProp = "message" Then
                         replyText = currentProp & " : "
                         Dim newByte() As Byte = System.Convert.FromBase64String(jReader.Value.ToString())
-                        asHL7Messages(iIndex) = ASCIIEncoding.UTF8.GetString(newByte)
+                        asHL7Messages(iIndex) = System.Text.Encoding.UTF8.GetString(newByte)
                         iIndex += 1
                     ElseIf currentProp = "controlId" Then
                         replyText += currentProp & " : "

@@ -2746,7 +2746,7 @@ Partial Class TestResults
     Structure Documents
         Dim messIndex As Integer
         Dim doc As String
-        Dim fielName As String
+        Dim fileName As String
         Dim pdf As String
     End Structure
 End Class

@@ -4,8 +4,8 @@ Imports System.Xml.Serialization
 
 
 ''' <summary>
-''' Display wrapper for a provider account. Every field starts as an empty string rather than
-''' Nothing.
+''' Display wrapper for a provider account. The parameterless constructor starts every field as
+''' an empty string rather than Nothing.
 ''' </summary>
 Public Class DisplayableProviderAccount
     Private idValue As String

@@ -975,7 +975,8 @@ Partial Class TestResults
             requestString += """"
             requestString += ":"
             requestString += """"
-            ' The control id is inserted without escaping, unlike the Base64 message above.
+            ' The control id is inserted without escaping too, though unlike the Base64 message
+            ' above it may hold characters that need it.
             requestString += sControlId
             requestString += """"
             requestString += "}"
@@ -1064,8 +1065,8 @@ Partial Class TestResults
 
     ''' <summary>
     ''' Each SelectedIndex assignment below fires its SelectedIndexChanged handler. The defaults are
-    ''' JAX-RS, Observation (max 50, tree shown) and "New Results" (date pickers hidden), and each
-    ''' handler clears the results area.
+    ''' JAX-RS, Observation (max 50, tree shown) and "New Results" (date pickers hidden), and the
+    ''' service and result-type handlers clear the results area.
     ''' </summary>
     Private Sub TestResults_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Set default selections for each drop down box.
@@ -1201,8 +1202,8 @@ Partial Class TestResults
         ResultsRetrievalService.setToken(GetAccessToken())
 
         Try
-            ' Every exception is handled inside this method, so the caller cannot tell success
-            ' from failure and shows its count message either way.
+            ' Every exception of the call below is handled inside this method, so the caller cannot
+            ' tell success from failure and shows its count message either way.
             Dim ackRes As Global.TestResults.ResultsRetrievalWebService.retrieveResultsResponse
             ''''''''''''''''''''''''''''''
             '    Invoke the service
@@ -1500,7 +1501,7 @@ Partial Class TestResults
     ''' </summary>
     Private Sub submitViaRest(encodedMessage As Byte(), request As WebRequest)
 
-        '   - *Content-Length*: Length of the request stream in ASCII characters.
+        '   - *Content-Length*: Length of the request stream in bytes.
         '     This value is set to content length of the message to be sent.
         request.ContentLength = encodedMessage.Length
 
@@ -1675,7 +1676,7 @@ Partial Class TestResults
 
     ''' <summary>
     ''' Acknowledges checked results by service and type. HL7 uses the checked list entries,
-    ''' observation uses the checked root nodes, and PDF uses the stored first document.
+    ''' observation uses the checked root nodes, and PDF goes through AckPrintableResults.
     ''' </summary>
     Private Sub btnAckResults_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAckResults.Click
 

@@ -57,7 +57,7 @@ Namespace PrintableResultsWebService
         
         ''' <summary>
         ''' This uses Shadows, not Overrides. Code that holds this instance typed as
-        ''' SoapHttpClientProtocol sets the base Url directly and skips the credential logic above.
+        ''' SoapHttpClientProtocol sets the base Url directly and skips the credential logic below.
         ''' </summary>
         Public Shadows Property Url() As String
             Get

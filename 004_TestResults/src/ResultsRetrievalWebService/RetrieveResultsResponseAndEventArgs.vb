@@ -231,9 +231,9 @@ Namespace ResultsRetrievalWebService
     Partial Public Class retrieveResultsResponse
         
         ''' <summary>
-        ''' Response type returned by all three operations below. errorMessages, providerAccounts
-        ''' and results are each repeated elements without a wrapper, and Nothing entries are
-        ''' written as xsi:nil.
+        ''' Response type returned by all three operations of RetrieveResultsService. errorMessages,
+        ''' providerAccounts and results are each repeated elements without a wrapper, and Nothing
+        ''' entries are written as xsi:nil.
         ''' </summary>
         Private errorMessagesField() As String
         

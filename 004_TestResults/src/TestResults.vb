@@ -493,7 +493,7 @@ Partial Class TestResults
     ''' parsers assign RequestID themselves.
     ''' </summary>
     Private Function responseResultsObservation(response As HttpWebResponse, maxMessages As String) As String
-        Dim replyText As String = ""
+        Dim sRequestId As String = ""
 
         Try
             ' Read the all of the data from the response stream
@@ -555,7 +555,7 @@ Partial Class TestResults
                     ElseIf currentProp = "requestId" Then
                         ' This gets the request identifier
                         If Not jReader.Value Is Nothing Then
-                            replyText = jReader.Value.ToString()
+                            sRequestId = jReader.Value.ToString()
                         End If
                     ElseIf currentProp = "documentId" Then
                         ReDim Preserve docList(iDocCount)
@@ -661,7 +661,7 @@ Partial Class TestResults
             response.Close()
         End Try
 
-        Return replyText
+        Return sRequestId
 
     End Function
 

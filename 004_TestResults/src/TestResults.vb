@@ -16,10 +16,6 @@ Imports Newtonsoft.Json
 Imports RestSharp
 
 Partial Class TestResults
-    Dim count As Integer = 0
-
-    Dim provider(0) As String
-    Dim providerAccount(0) As String
     Dim provAcctId As String
     Dim controlId As String
     ''' <summary>

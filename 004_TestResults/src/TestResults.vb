@@ -678,7 +678,7 @@ Partial Class TestResults
 
             Dim jReader As JsonTextReader = New JsonTextReader(New StringReader(allData))
             Dim currentProp As String
-            Dim iIndex As Integer = 0
+            Dim iResultCount As Integer = 0
             Dim iDocument As Integer = 0
             ' The fixed size is 51 slots, indices 0..50. A "documents" count reaching 52 throws
             ' IndexOutOfRangeException. Resizing asHL7Messages here also drops any HL7 messages
@@ -720,7 +720,7 @@ Partial Class TestResults
                             ' AckPrintableResults sends that one.
                             controlId = jReader.Value.ToString()
                             lstGetResults.Items.Add("Control ID = " & jReader.Value.ToString() & vbCrLf)
-                            iIndex += 1
+                            iResultCount += 1
                         End If
                     ElseIf currentProp = "providerAcctId" Then
                         provAcctId = jReader.Value.ToString()
@@ -755,7 +755,7 @@ Partial Class TestResults
                 MsgBox("No results found")
             End If
             ' The count shown is the number of control ids listed, not the number of documents.
-            lblNumGetResults.Text = iIndex
+            lblNumGetResults.Text = iResultCount
             lstGetResults.Update()
 
         Finally

@@ -241,8 +241,8 @@ Public Class TestDocumentUpload
                     Dim accountName As String = account.accountName
                     Dim accountNumber As String = account.accountId
                     Dim providerName As String = account.provider.name
-                    Dim treeViewOutput As String = "Id=<" + accountNumber + "> Name=<" + accountName + "> Provider=<" + providerName + ">"
-                    lstProviderAccts.Items.Add(treeViewOutput)
+                    Dim accountListEntry As String = "Id=<" + accountNumber + "> Name=<" + accountName + "> Provider=<" + providerName + ">"
+                    lstProviderAccts.Items.Add(accountListEntry)
                 Next
             End If
 

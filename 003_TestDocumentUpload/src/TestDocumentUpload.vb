@@ -292,8 +292,8 @@ Public Class TestDocumentUpload
         encodedDocXml = Convert.ToBase64String(docXmlBytes)
 
         Dim soapMsg As String = String.Format(SOAP_MSG, encodedDocXml)
-        txtBoxDocSoapMsg.Text = Replace(soapMsg.ToString, vbCrLf, Chr(13)) 'Clean up way the message is displayed in the textbox
-        txtBoxDocSoapMsg.Text = Replace(soapMsg.ToString, Chr(13), vbCrLf) 'Clean up way the message is displayed in the textbox
+        txtBoxDocSoapMsg.Text = Replace(soapMsg, vbCrLf, Chr(13)) 'Clean up way the message is displayed in the textbox
+        txtBoxDocSoapMsg.Text = Replace(soapMsg, Chr(13), vbCrLf) 'Clean up way the message is displayed in the textbox
       Else
         txtBoxClinicalDocXml.Text = MISSING_REQUIRED_FIELD_TO_GENERATE_MESSAGES
         txtBoxDocSoapMsg.Text = MISSING_REQUIRED_FIELD_TO_GENERATE_MESSAGES

@@ -331,8 +331,8 @@ Public Class TestDocumentUpload
             txtResults.Text = "Response Code: " + response.StatusCode.ToString + vbCrLf
 
             ' Write results to screen
-            responseFromServer = Replace(responsefromserver, vbCrLf, Chr(10)) 'reformat returned results
-            txtResults.Text += Replace(responsefromserver, Chr(10), vbCrLf) + vbCrLf 'reformat returned results
+            responseFromServer = Replace(responseFromServer, vbCrLf, Chr(10)) 'reformat returned results
+            txtResults.Text += Replace(responseFromServer, Chr(10), vbCrLf) + vbCrLf 'reformat returned results
 
         Catch ex As WebException
             txtResults.Text = "Error sending." & vbCrLf

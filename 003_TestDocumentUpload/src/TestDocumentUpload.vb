@@ -167,13 +167,13 @@ Public Class TestDocumentUpload
             Dim result As DialogResult = ofdDocToUpload.ShowDialog(Me)
             If result = Windows.Forms.DialogResult.OK Then
                 txtBoxFileName.Text = ofdDocToUpload.FileName
-                Dim reader As Stream
-                reader = ofdDocToUpload.OpenFile()
-                If reader IsNot Nothing Then
-                    Dim myStream As StreamReader = New StreamReader(reader)
-                    Dim fileContents As String = myStream.ReadToEnd()
-                    myStream.Close()
+                Dim fileStream As Stream
+                fileStream = ofdDocToUpload.OpenFile()
+                If fileStream IsNot Nothing Then
+                    Dim reader As StreamReader = New StreamReader(fileStream)
+                    Dim fileContents As String = reader.ReadToEnd()
                     reader.Close()
+                    fileStream.Close()
                     documentId = "000000" + Int(Rnd() * 1000000).ToString
                     documentId = documentId.Substring(documentId.Length - 6)
                     Dim fileDate As Date = FileDateTime(ofdDocToUpload.FileName)
@@ -357,16 +357,16 @@ Public Class TestDocumentUpload
             sfdSaveTranscriptionXml.RestoreDirectory = True
             Dim result As DialogResult = sfdSaveTranscriptionXml.ShowDialog(Me)
             If result = Windows.Forms.DialogResult.OK Then
-                Dim writer As Stream
-                writer = sfdSaveTranscriptionXml.OpenFile()
-                If writer IsNot Nothing Then
-                    Dim myStream As StreamWriter = New StreamWriter(writer)
+                Dim fileStream As Stream
+                fileStream = sfdSaveTranscriptionXml.OpenFile()
+                If fileStream IsNot Nothing Then
+                    Dim writer As StreamWriter = New StreamWriter(fileStream)
                     Dim transXml As String = Replace(txtBoxTranscriptionMsg.Text, vbCrLf, Chr(13)) 'Clean up way the transcription xml is formated on the form
                     Try
-                        myStream.Write(transXml)
+                        writer.Write(transXml)
                     Finally
-                        myStream.Close()
                         writer.Close()
+                        fileStream.Close()
                     End Try
                 End If
             End If
@@ -382,13 +382,13 @@ Public Class TestDocumentUpload
             ofdTranscriptionXml.RestoreDirectory = True
             Dim result As DialogResult = ofdTranscriptionXml.ShowDialog(Me)
             If result = Windows.Forms.DialogResult.OK Then
-                Dim reader As Stream
-                reader = ofdTranscriptionXml.OpenFile()
-                If reader IsNot Nothing Then
-                    Dim myStream As StreamReader = New StreamReader(reader)
-                    txtBoxTranscriptionMsg.Text = myStream.ReadToEnd()
-                    myStream.Close()
+                Dim fileStream As Stream
+                fileStream = ofdTranscriptionXml.OpenFile()
+                If fileStream IsNot Nothing Then
+                    Dim reader As StreamReader = New StreamReader(fileStream)
+                    txtBoxTranscriptionMsg.Text = reader.ReadToEnd()
                     reader.Close()
+                    fileStream.Close()
                     txtBoxTranscriptionMsg.Text = Replace(txtBoxTranscriptionMsg.Text, vbCrLf, Chr(13))
                     txtBoxTranscriptionMsg.Text = Replace(txtBoxTranscriptionMsg.Text, Chr(13), vbCrLf)
                 End If

@@ -43,7 +43,7 @@ Namespace DocumentRoutingWebService
         Public Sub New()
             MyBase.New
             ' The endpoint comes from application settings. Pointing the tool at another server is
-            ' a settings change, and it passes through the Url rule above.
+            ' a settings change, and it passes through the Url rule below.
             Me.Url = My.MySettings.Default.TestUpload_DocumentRoutingService_DocumentRoutingService
             If (Me.IsLocalFileSystemWebService(Me.Url) = true) Then
                 Me.UseDefaultCredentials = true

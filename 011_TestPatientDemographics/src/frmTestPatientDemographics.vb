@@ -152,8 +152,8 @@ Partial Public Class frmTestPatientDemographics
             End If
 
             Dim startTime As Long = Now.Ticks
-            Dim fh As PatientDemographicClient = New PatientDemographicClient(txtUserName.Text, txtPassword.Text, cboWebServiceURL.Text)
-            txtResults.Text = fh.sendRealTime(buildADTMessage(txtADTMessage.Text))
+            Dim client As PatientDemographicClient = New PatientDemographicClient(txtUserName.Text, txtPassword.Text, cboWebServiceURL.Text)
+            txtResults.Text = client.sendRealTime(buildADTMessage(txtADTMessage.Text))
             Dim endTime As Long = Now.Ticks
             ' A tick is 100 ns, so dividing by 10000 gives milliseconds, for example 2,500,000
             ' ticks is 250 ms. The time also covers building the client and the message.
@@ -204,8 +204,8 @@ Partial Public Class frmTestPatientDemographics
             End If
 
             Dim startTime As Long = Now.Ticks
-            Dim fh As PatientDemographicClient = New PatientDemographicClient(txtUserName.Text, txtPassword.Text, cboWebServiceURL.Text)
-            txtResults.Text = fh.sendBatchMode(buildADTMessage(txtADTMessage.Text))
+            Dim client As PatientDemographicClient = New PatientDemographicClient(txtUserName.Text, txtPassword.Text, cboWebServiceURL.Text)
+            txtResults.Text = client.sendBatchMode(buildADTMessage(txtADTMessage.Text))
             Dim endTime As Long = Now.Ticks
             txtResults.Text &= "Request Time: " & ((endTime - startTime) / 10000).ToString & " ms."
 

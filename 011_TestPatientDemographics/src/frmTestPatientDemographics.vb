@@ -160,10 +160,9 @@ Partial Public Class frmTestPatientDemographics
             txtResults.Text &= "Request Time: " & ((endTime - startTime) / 10000).ToString & " ms."
 
         Catch ex As Net.WebException
-            Dim error_message = ex.Message
             ' Matching is on the exact exception text, so any other wording falls through to Case
             ' Else.
-            Select Case error_message
+            Select Case ex.Message
                 Case EXCEPTION_FORBIDDEN
                     ' A 403 is taken to mean that a path was entered after the base address.
                     MsgBox("The URL is incorrect.  Only the base of the URL should be entered.  For example, in the certification environment, enter http://cert.hub.example/" & vbCrLf &
@@ -210,8 +209,7 @@ Partial Public Class frmTestPatientDemographics
             txtResults.Text &= "Request Time: " & ((endTime - startTime) / 10000).ToString & " ms."
 
         Catch ex As Net.WebException
-            Dim error_message = ex.Message
-            Select Case error_message
+            Select Case ex.Message
                 Case EXCEPTION_FORBIDDEN
                     MsgBox("The URL is incorrect.  Only the base of the URL should be entered.  For example, in the certification environment, enter http://cert.hub.example/" & vbCrLf &
                            "Details: " & ex.Message, MsgBoxStyle.OkOnly, "Patient Demographics Client")

@@ -22,7 +22,7 @@ Public Class PatientDemographicClient
     Private Const EXCEPTION_UNABLE_CONNECT As String = "The underlying connection was closed: Unable to connect to the remote server."
 
     'Escape String for ADT Message
-    Private ADT_MESSAGE As String = ""
+    Private mADTMessage As String = ""
 
     Public Sub New(UserName As String, Password As String, WebServiceURL As String)
 
@@ -90,9 +90,9 @@ Public Class PatientDemographicClient
             If ADTMessage.Length > 0 Then
                 ' VB does not interpret escapes, so this removes the two-character text
                 ' backslash-n, not line feeds.
-                ADT_MESSAGE = ADTMessage.Replace("\n", "")
+                mADTMessage = ADTMessage.Replace("\n", "")
             Else
-                ADT_MESSAGE = ""
+                mADTMessage = ""
             End If
 
             ' Base64 holds no quote or backslash, so plain concatenation still yields valid JSON.
@@ -100,7 +100,7 @@ Public Class PatientDemographicClient
             ' CRLF must be replaced before LF, or each CRLF would become two CRs; e.g. "A\r\nB\nC"
             ' becomes "A\rB\rC", CR being the HL7 segment separator. Encoding.Default is the
             ' machine's ANSI code page.
-            body = body & System.Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(ADT_MESSAGE.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)))
+            body = body & System.Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(mADTMessage.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)))
             body = body & Chr(34)
             body = body & "}"
 
@@ -156,13 +156,13 @@ Public Class PatientDemographicClient
 
         Try
             If ADTMessage.Length > 0 Then
-                ADT_MESSAGE = ADTMessage.Replace("\n", "")
+                mADTMessage = ADTMessage.Replace("\n", "")
             Else
-                ADT_MESSAGE = ""
+                mADTMessage = ""
             End If
 
             Dim body As String = "{" & Chr(34) & "adtMessage" & Chr(34) & ":" & Chr(34)
-            body = body & System.Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(ADT_MESSAGE.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)))
+            body = body & System.Convert.ToBase64String(System.Text.Encoding.Default.GetBytes(mADTMessage.Replace(vbCrLf, vbCr).Replace(vbLf, vbCr)))
             body = body & Chr(34)
             body = body & "}"
 

@@ -45,7 +45,7 @@ Namespace RadiologyResultSubmitService
         
         ''' <summary>
         ''' Shadows hides the base member only through this type. Setting Url through a
-        ''' SoapHttpClientProtocol reference skips the credential adjustment above.
+        ''' SoapHttpClientProtocol reference skips the credential adjustment below.
         ''' </summary>
         Public Shadows Property Url() As String
             Get

@@ -103,7 +103,7 @@ Public Class TestDocumentUpload
                 sendTranscription()
             End If
             Dim requestEndTime As Long = Now.Ticks
-            txtResults.Text += "Request Time: " & ((requestEndTime - requestStartTime) / 10000).ToString & " ms."
+            txtResults.Text += "Request Time: " & ((requestEndTime - requestStartTime) / TimeSpan.TicksPerMillisecond).ToString & " ms."
         Catch ex As WebException
             Select Case ex.Message
                 Case EXCEPTION_FORBIDDEN

@@ -157,7 +157,7 @@ Partial Public Class frmTestPatientDemographics
             Dim endTime As Long = Now.Ticks
             ' A tick is 100 ns, so dividing by 10000 gives milliseconds, for example 2,500,000
             ' ticks is 250 ms. The time also covers building the client and the message.
-            txtResults.Text &= "Request Time: " & ((endTime - startTime) / 10000).ToString & " ms."
+            txtResults.Text &= "Request Time: " & ((endTime - startTime) / TimeSpan.TicksPerMillisecond).ToString & " ms."
 
         Catch ex As Net.WebException
             ' Matching is on the exact exception text, so any other wording falls through to Case
@@ -206,7 +206,7 @@ Partial Public Class frmTestPatientDemographics
             Dim client As PatientDemographicClient = New PatientDemographicClient(txtUserName.Text, txtPassword.Text, cboWebServiceURL.Text)
             txtResults.Text = client.sendBatchMode(buildADTMessage(txtADTMessage.Text))
             Dim endTime As Long = Now.Ticks
-            txtResults.Text &= "Request Time: " & ((endTime - startTime) / 10000).ToString & " ms."
+            txtResults.Text &= "Request Time: " & ((endTime - startTime) / TimeSpan.TicksPerMillisecond).ToString & " ms."
 
         Catch ex As Net.WebException
             Select Case ex.Message

@@ -66,7 +66,7 @@ Public Class TestRadiologyResults
             Dim lngEnd As Long = Now.Ticks
             ' A tick is 100 ns, so 10000 ticks make 1 ms. For example, 25,000,000 ticks show as
             ' 2500 ms.
-            txtResults.Text &= "Request Time: " & ((lngEnd - lngStart) / 10000).ToString & " ms."
+            txtResults.Text &= "Request Time: " & ((lngEnd - lngStart) / TimeSpan.TicksPerMillisecond).ToString & " ms."
 
         Catch wex As Net.WebException
 
